@@ -6,6 +6,10 @@ Partial Public Class frmMain
 	Inherits System.Windows.Forms.Form
 
     Private WithEvents EcmReceiver As tenEcmReceive.tenEcmReceive
+    ''' <summary>
+    ''' Readings from tenEcmServer by time received, the last 60 minutes.
+    ''' </summary>
+    Private RealtimeData As New SortedList(Of DateTime, Double())
 
 	Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -45,7 +49,7 @@ Partial Public Class frmMain
 		'------------------------------------------------
 		' Setup File for an Image used for reports
 		'------------------------------------------------
-		ChartFile = My.Computer.FileSystem.SpecialDirectories.Temp & "\tenEcmCharts.png"
+		ChartFile = My.Computer.FileSystem.SpecialDirectories.Temp & Path.DirectorySeparatorChar & "tenEcmCharts.png"
 
 		'------------------------------------------------
 		' Setup the Network Receive Interface
@@ -95,8 +99,8 @@ Partial Public Class frmMain
         Else
             Dim baseFolder As String = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData
             ' IndexOf returns -1 when the folder name is absent, and Substring then throws.
-            Dim index As Integer = baseFolder.IndexOf("tenEcmCharts\")
-            DbPath = baseFolder.Substring(0, index) & "tenEcmDbLogger\tenEcm12xx.db3"
+            Dim index As Integer = baseFolder.IndexOf("tenEcmCharts" & Path.DirectorySeparatorChar)
+            DbPath = baseFolder.Substring(0, index) & Path.Combine("tenEcmDbLogger", "tenEcm12xx.db3")
         End If
         txtDbFilePath.Text = DbPath
 
@@ -273,7 +277,7 @@ Partial Public Class frmMain
 		If (DateDiff(DateInterval.Day,
 					 My.Settings.FromDate,
 					 Now) < 0) Then
-			My.Settings.FromDate = Now
+			My.Settings.FromDate = datFrom.MaxDate
 			My.Settings.Save()
 		End If
 
@@ -290,7 +294,7 @@ Partial Public Class frmMain
 		If DateDiff(DateInterval.Day,
 				My.Settings.ToDate,
 				Now) < 0 Then
-			My.Settings.ToDate = Now
+			My.Settings.ToDate = datTo.MaxDate
 			My.Settings.Save()
 		End If
 
@@ -331,6 +335,314 @@ Partial Public Class frmMain
 		Else
 			cboChartType.SelectedIndex = 0
         End If
+
+    End Sub
+
+    '------------------------------------------------
+    ' Log, Version and Network Interfaces
+    '------------------------------------------------
+    Private Sub tenLog(ByVal Message As String)
+
+        lstLog.Items.Add(Format(Now, "yyyy-MM-dd HH:mm:ss") & "  " & Message)
+        lstLog.TopIndex = lstLog.Items.Count - 1
+
+    End Sub
+
+    Private Function Version() As String
+
+        Return My.Application.Info.Version.ToString
+
+    End Function
+
+    ''' <summary>
+    ''' "Any" first, then the IPv4 addresses of this machine.
+    ''' </summary>
+    Private Function GetIpAddresses() As String()
+
+        Dim addresses As New List(Of String)
+        addresses.Add("Any")
+        For Each anInterface As NetworkInformation.NetworkInterface In NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
+            For Each anAddress As NetworkInformation.UnicastIPAddressInformation In anInterface.GetIPProperties().UnicastAddresses
+                If anAddress.Address.AddressFamily = Sockets.AddressFamily.InterNetwork Then
+                    addresses.Add(anAddress.Address.ToString)
+                End If
+            Next
+        Next
+        Return addresses.ToArray
+
+    End Function
+
+    '------------------------------------------------
+    ' tenEcmDbLogger History File
+    '------------------------------------------------
+    ''' <summary>
+    ''' True when the file exists and holds the HourlyData table that tenEcmDbLogger writes.
+    ''' Opening a missing file would create it, so that is checked first.
+    ''' </summary>
+    Private Function TableExists(ByVal FilePath As String) As Boolean
+
+        If Not File.Exists(FilePath) Then Return False
+        Try
+            Conn.ConnectionString = "Data Source=" & FilePath
+            Conn.Open()
+            Cmd = New SQLiteCommand("SELECT COUNT(*) FROM sqlite_master WHERE type = 'table' AND name = @Name", Conn)
+            Cmd.Parameters.AddWithValue("@Name", "HourlyData")
+            Return CInt(Cmd.ExecuteScalar()) > 0
+        Catch ex As Exception
+            tenLog("DB error: " & ex.Message)
+            Return False
+        Finally
+            Conn.Close()
+        End Try
+
+    End Function
+
+    '------------------------------------------------
+    ' Channel Selections and Colors
+    '------------------------------------------------
+    ''' <summary>
+    ''' Fills the nine channel lists with the channel names and restores the saved choice, an index
+    ''' into ChannelNames or -1 for none.
+    ''' </summary>
+    Private Sub RefreshChannelNames()
+
+        For anIndex As Integer = 0 To 8
+            ChannelCbos(anIndex).Items.Clear()
+            For Each channelName As String In My.Settings.ChannelNames
+                ChannelCbos(anIndex).Items.Add(channelName)
+            Next
+            ChannelCbos(anIndex).SelectedIndex = CInt(My.Settings.SelectedChannels(anIndex))
+        Next
+
+        FillSelectedChannels()
+
+    End Sub
+
+    ''' <summary>
+    ''' The chosen channels, in list order, go to SelectedChannelsIndex, their colour buttons to
+    ''' SelectedColorsIndex, and their names to the Select Channels list, all checked.
+    ''' </summary>
+    Private Sub FillSelectedChannels()
+
+        Dim channels As New List(Of Integer)
+        Dim colors As New List(Of Integer)
+
+        chklstChannels.Items.Clear()
+        For anIndex As Integer = 0 To 8
+            If ChannelCbos(anIndex).SelectedIndex >= 0 Then
+                channels.Add(ChannelCbos(anIndex).SelectedIndex)
+                colors.Add(anIndex + 1)
+                chklstChannels.Items.Add(ChannelCbos(anIndex).Items(ChannelCbos(anIndex).SelectedIndex), True)
+            End If
+        Next
+        SelectedChannelsIndex = channels.ToArray
+        SelectedColorsIndex = colors.ToArray
+
+    End Sub
+
+    Private Sub ChannelSelectedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        If Not UpAndRunning Then Exit Sub
+
+        For anIndex As Integer = 0 To 8
+            My.Settings.SelectedChannels(anIndex) = ChannelCbos(anIndex).SelectedIndex.ToString
+        Next
+        ' Assigned back so that a changed default collection is saved under Mono too.
+        My.Settings.SelectedChannels = My.Settings.SelectedChannels
+        My.Settings.Save()
+
+        FillSelectedChannels()
+        GenerateChart()
+
+    End Sub
+
+    Private Sub ChannelColorClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        Dim colorButton As Button = sender
+        dlgColor.Color = colorButton.BackColor
+        If dlgColor.ShowDialog() = DialogResult.OK Then
+            colorButton.BackColor = dlgColor.Color
+            My.Settings.ChannelColors(colorButton.Tag) = dlgColor.Color.ToArgb.ToString
+            My.Settings.ChannelColors = My.Settings.ChannelColors
+            My.Settings.Save()
+            GenerateChart()
+        End If
+
+    End Sub
+
+    '------------------------------------------------
+    ' Real Time Data from tenEcmServer
+    '------------------------------------------------
+    Private Sub EcmReceiver_DataReceived(ByVal Sequence As Long, ByVal Readings() As Double) Handles EcmReceiver.DataReceived
+
+        PacketsReceived += 1
+        lblPacketsReceived.Text = PacketsReceived & " Packets Received"
+
+        ' The first packet sets where the count starts; after it, every skipped sequence number
+        ' is a dropped packet.
+        SequenceNumber = Sequence
+        If PacketsReceived > 1 And SequenceNumber > LastSequenceNumber + 1 Then
+            SequenceErrors += SequenceNumber - LastSequenceNumber - 1
+            lblDroppedPackets.Text = SequenceErrors & " Dropped Packets"
+            tenLog("Dropped " & (SequenceNumber - LastSequenceNumber - 1) & " packet(s) after sequence " & LastSequenceNumber)
+        End If
+        LastSequenceNumber = SequenceNumber
+
+        ' Keep the last 60 minutes, the longest that Real Time shows.
+        RealtimeData(Now) = Readings
+        While RealtimeData.Keys(0) < Now.AddMinutes(-60)
+            RealtimeData.RemoveAt(0)
+        End While
+
+        If cboChartType.Text = "Real Time" Then GenerateChart()
+
+    End Sub
+
+    Private Sub EcmReceiver_ReceiveTimeout(ByVal Seconds As Integer) Handles EcmReceiver.ReceiveTimeout
+
+        tenLog("Nothing received from tenEcmServer for " & Seconds & " seconds")
+
+    End Sub
+
+    Private Sub EcmReceiver_ReceiveError(ByVal Message As String) Handles EcmReceiver.ReceiveError
+
+        tenLog(Message)
+
+    End Sub
+
+    Private Sub cboShowLastMinutes_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboShowLastMinutes.SelectedIndexChanged
+
+        If Not UpAndRunning Then Exit Sub
+
+        My.Settings.ShowLastMinutes = cboShowLastMinutes.SelectedIndex
+        My.Settings.Save()
+        GenerateChart()
+
+    End Sub
+
+    '------------------------------------------------
+    ' Charts
+    '------------------------------------------------
+    ''' <summary>
+    ''' Shows the controls the chosen chart type uses: the minutes list for Real Time, the date
+    ''' range for the history charts.
+    ''' </summary>
+    Private Sub ShowChart()
+
+        Dim realTime As Boolean = (cboChartType.Text = "Real Time")
+
+        lblShowLast.Visible = realTime
+        lblShowLastMinutes.Visible = realTime
+        cboShowLastMinutes.Visible = realTime
+        lblPacketsReceived.Visible = realTime
+        pnlDates.Visible = Not realTime
+        btnDatesUpdate.Visible = Not realTime
+
+        tabEcm.SelectedTab = pagChart
+
+    End Sub
+
+    ''' <summary>
+    ''' Total Power is Ch1, Ch2 or both, as TotalPowerChannel says.
+    ''' </summary>
+    Private Function GetTotalPower(ByVal Readings() As Double) As Double
+
+        Select Case My.Settings.TotalPowerChannel
+            Case 2
+                Return Readings(2)
+            Case 3
+                Return Readings(0) + Readings(2)
+            Case Else
+                Return Readings(0)
+        End Select
+
+    End Function
+
+    ''' <summary>
+    ''' Draws the chosen chart type into ChartFile and picChart, and fills the Data tab with the
+    ''' rows behind it. A chart has Total Power first, then each chosen channel that is checked in
+    ''' the Select Channels list.
+    ''' </summary>
+    Private Sub GenerateChart()
+
+        Dim chart As New EcmChart(ChartFile)
+        Dim data As New SortedList(Of DateTime, Double())
+        Dim channels As New List(Of Integer)
+        Dim legends As New List(Of String)
+        Dim colors As New List(Of Color)
+        Dim title As String
+
+        ' The checked Total Power radio decides the next chart
+        Dim totalPowerChannel As Integer = 1
+        If radCh2.Checked Then totalPowerChannel = 2
+        If radBoth.Checked Then totalPowerChannel = 3
+        If My.Settings.TotalPowerChannel <> totalPowerChannel Then
+            My.Settings.TotalPowerChannel = totalPowerChannel
+            My.Settings.Save()
+        End If
+
+        legends.Add("Total Power")
+        colors.Add(Color.FromArgb(CInt(My.Settings.ChannelColors(0))))
+        For anIndex As Integer = 0 To SelectedChannelsIndex.Length - 1
+            If chklstChannels.GetItemChecked(anIndex) Then
+                channels.Add(SelectedChannelsIndex(anIndex))
+                legends.Add(My.Settings.ChannelNames(SelectedChannelsIndex(anIndex)))
+                colors.Add(Color.FromArgb(CInt(My.Settings.ChannelColors(SelectedColorsIndex(anIndex)))))
+            End If
+        Next
+        chart.Legends = legends.ToArray
+        chart.Colors = colors.ToArray
+
+        Dim toColumns = Function(Readings() As Double) As Double()
+                            Dim columns As New List(Of Double)
+                            columns.Add(GetTotalPower(Readings))
+                            For Each channel As Integer In channels
+                                columns.Add(Readings(channel))
+                            Next
+                            Return columns.ToArray
+                        End Function
+
+        grdEcm.Rows.Clear()
+
+        Select Case cboChartType.Text
+            Case Else
+                Dim minutes As Integer = CInt(cboShowLastMinutes.Text)
+                title = "Real Time: last " & minutes & " minutes (Watts)"
+                For Each reading As KeyValuePair(Of DateTime, Double()) In RealtimeData
+                    If reading.Key >= Now.AddMinutes(-minutes) Then
+                        data.Add(reading.Key, toColumns(reading.Value))
+                        AddGridRow(reading.Key.Year, reading.Key.Month, reading.Key.Day, Format(reading.Key, "HH:mm:ss"), reading.Value)
+                    End If
+                Next
+                chart.Ytitle = "Watts"
+                If data.Count > 0 Then
+                    Dim message As String = chart.CreateRealtimeChart(data)
+                    If message <> "" Then tenLog("Chart error: " & message)
+                End If
+        End Select
+
+        lblChartTitle.Text = title
+        lblDataTitle.Text = title
+
+        ' The chart is read into memory, so the file stays free for the next chart.
+        Dim oldImage As Image = picChart.Image
+        If data.Count > 0 Then
+            picChart.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(ChartFile)))
+        Else
+            picChart.Image = Nothing
+        End If
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+
+    End Sub
+
+    Private Sub AddGridRow(ByVal RowYear As Object, ByVal RowMonth As Object, ByVal RowDay As Object, ByVal RowHour As Object, ByVal Readings() As Double)
+
+        Dim cells As New List(Of Object)
+        cells.AddRange(New Object() {RowYear, RowMonth, RowDay, RowHour, Format(GetTotalPower(Readings), "#,0")})
+        For Each reading As Double In Readings
+            cells.Add(Format(reading, "#,0"))
+        Next
+        grdEcm.Rows.Add(cells.ToArray)
 
     End Sub
 
