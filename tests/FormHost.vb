@@ -20,7 +20,10 @@ Friend Class FormHost
     ''' Resets the settings; Prepare may change them before the form loads.
     ''' </summary>
     Public Sub New(Optional ByVal Prepare As Action(Of tenEcmCharts.My.MySettings) = Nothing)
-        Settings.Reset()
+        ' Reset does not restore the defaults under Mono, so each setting gets its default here.
+        For Each setting As Configuration.SettingsProperty In Settings.Properties
+            Settings(setting.Name) = New Configuration.SettingsPropertyValue(setting).PropertyValue
+        Next
         NextPort += 1
         Port = NextPort
         Settings.UdpPort = Port
@@ -64,6 +67,26 @@ Friend Class FormHost
 
     Public Function LogText() As String
         Return String.Join(vbLf, Form.lstLog.Items.Cast(Of String))
+    End Function
+
+    ''' <summary>
+    ''' Builds a history file with the tenEcmDbLogger stand-in from CSV rows.
+    ''' </summary>
+    Public Shared Function MakeHistoryFile(ByVal Rows As String) As String
+        Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+        Dim dbFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".db3")
+        File.WriteAllText(dbFile & ".csv", Rows)
+        Dim logger As New ProcessStartInfo("bash", String.Format("""{0}"" ""{1}"" ""{1}.csv""", Path.Combine(root, "stubs", "tenEcmDbLogger", "tenEcmDbLogger"), dbFile))
+        logger.UseShellExecute = False
+        Using run As Process = Process.Start(logger)
+            run.WaitForExit()
+            Assert.Equal(0, run.ExitCode)
+        End Using
+        Return dbFile
+    End Function
+
+    Public Function GridRows() As String()
+        Return Form.grdEcm.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToArray
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

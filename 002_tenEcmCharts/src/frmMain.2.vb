@@ -520,6 +520,72 @@ Partial Public Class frmMain
 
     End Sub
 
+    Private Sub cboChartType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboChartType.SelectedIndexChanged
+
+        If Not UpAndRunning Then Exit Sub
+
+        My.Settings.ChartType = cboChartType.Text
+        My.Settings.Save()
+        ShowChart()
+        GenerateChart()
+
+    End Sub
+
+    Private Sub tabEcm_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabEcm.SelectedIndexChanged
+
+        If Not UpAndRunning Then Exit Sub
+
+        If tabEcm.SelectedTab Is pagChart Or tabEcm.SelectedTab Is pagData Then GenerateChart()
+
+    End Sub
+
+    Private Sub btnDatesUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDatesUpdate.Click
+
+        My.Settings.UseDates = chkDates.Checked
+        My.Settings.UseToday = chkToday.Checked
+        My.Settings.FromDate = datFrom.Value
+        My.Settings.ToDate = datTo.Value
+        My.Settings.Save()
+
+        datFrom.Enabled = My.Settings.UseDates
+        datTo.Enabled = My.Settings.UseDates And Not My.Settings.UseToday
+        chkToday.Enabled = My.Settings.UseDates
+        FillDateControls()
+
+        GenerateChart()
+
+    End Sub
+
+    Private Sub btnDbFilePath_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDbFilePath.Click
+
+        dlgFile.FileName = DbPath
+        If dlgFile.ShowDialog() = DialogResult.OK Then OpenDbFile(dlgFile.FileName)
+
+    End Sub
+
+    ''' <summary>
+    ''' Uses the chosen file from now on; the history chart types are offered only when it holds
+    ''' tenEcmDbLogger's table.
+    ''' </summary>
+    Private Sub OpenDbFile(ByVal FilePath As String)
+
+        DbPath = FilePath
+        My.Settings.DbFilePath = DbPath
+        My.Settings.Save()
+        txtDbFilePath.Text = DbPath
+
+        FoundDB = TableExists(DbPath)
+        lblNoData.Visible = Not FoundDB
+        If FoundDB Then
+            tenLog("Using DB file: " & DbPath)
+        Else
+            tenLog("DB missing: " & DbPath)
+        End If
+
+        FillChartSelectionList()
+
+    End Sub
+
     '------------------------------------------------
     ' Charts
     '------------------------------------------------
@@ -602,9 +668,58 @@ Partial Public Class frmMain
                             Return columns.ToArray
                         End Function
 
+        ' Sizing the grid once, after the rows are in, is much faster than for every row.
+        grdEcm.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
+        grdEcm.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None
         grdEcm.Rows.Clear()
 
+        Dim range As String = ""
+        If cboChartType.Text <> "Real Time" Then
+            ReadHourlyData()
+            chart.Ytitle = "Watt Hours"
+            If My.Settings.UseDates Then
+                range = " from " & Format(My.Settings.FromDate, "MM/dd/yyyy") & " to " & Format(RangeToDate(), "MM/dd/yyyy")
+            End If
+        End If
+        title = cboChartType.Text & range & " (Watt Hours)"
+
         Select Case cboChartType.Text
+            Case "Every Hour"
+                For Each row As KeyValuePair(Of DateTime, Double()) In HourlyData
+                    data.Add(row.Key, toColumns(row.Value))
+                    AddGridRow(row.Key.Year, row.Key.Month, row.Key.Day, row.Key.Hour, row.Value)
+                Next
+                chart.XaxisFormat = If(HourlyData.Count > 48, "MM/dd", "MM/dd HH:mm")
+                If data.Count > 0 Then chart.CreateHourlyChart(data)
+
+            Case "Every Day"
+                For Each row As KeyValuePair(Of DateTime, Double()) In SumHourlyData(Function(d) d.Date)
+                    data.Add(row.Key, toColumns(row.Value))
+                    AddGridRow(row.Key.Year, row.Key.Month, row.Key.Day, "", row.Value)
+                Next
+                chart.XaxisFormat = "MM/dd/yy"
+                If data.Count > 0 Then chart.CreateDailyChart(data)
+
+            Case "Every Month"
+                For Each row As KeyValuePair(Of DateTime, Double()) In SumHourlyData(Function(d) New DateTime(d.Year, d.Month, 1))
+                    data.Add(row.Key, toColumns(row.Value))
+                    AddGridRow(row.Key.Year, row.Key.Month, "", "", row.Value)
+                Next
+                If data.Count > 0 Then chart.CreateMonthlyChart(data)
+
+            Case "Average Hour"
+                ' Each hour of the day is averaged over the rows that hold it.
+                Dim averages As New SortedList(Of Integer, Double())
+                For Each row As KeyValuePair(Of DateTime, Double()) In SumHourlyData(Function(d) New DateTime(1, 1, 1, d.Hour, 0, 0))
+                    Dim rowHour As Integer = row.Key.Hour
+                    Dim days As Integer = HourlyData.Keys.Where(Function(d) d.Hour = rowHour).Count()
+                    Dim average() As Double = row.Value.Select(Function(v) v / days).ToArray
+                    averages.Add(rowHour, toColumns(average))
+                    data.Add(row.Key, averages(rowHour))
+                    AddGridRow("", "", "", rowHour, average)
+                Next
+                If data.Count > 0 Then chart.CreateAverageHourChart(averages)
+
             Case Else
                 Dim minutes As Integer = CInt(cboShowLastMinutes.Text)
                 title = "Real Time: last " & minutes & " minutes (Watts)"
@@ -621,6 +736,9 @@ Partial Public Class frmMain
                 End If
         End Select
 
+        grdEcm.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
+        grdEcm.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
+
         lblChartTitle.Text = title
         lblDataTitle.Text = title
 
@@ -635,7 +753,67 @@ Partial Public Class frmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Reads the rows of the history file into HourlyData, within the date range when Use Range
+    ''' is on; each row holds the nine channels.
+    ''' </summary>
+    Private Sub ReadHourlyData()
+
+        HourlyData.Clear()
+        Try
+            Conn.ConnectionString = "Data Source=" & DbPath
+            Conn.Open()
+            Cmd = New SQLiteCommand("SELECT Year, Month, Day, Hour, Ch1, Ch1Polar, Ch2, Ch2Polar, Aux1, Aux2, Aux3, Aux4, Aux5 FROM HourlyData", Conn)
+            If My.Settings.UseDates Then
+                Cmd.CommandText &= " WHERE Year * 10000 + Month * 100 + Day BETWEEN @FromDay AND @ToDay"
+                Cmd.Parameters.AddWithValue("@FromDay", CInt(Format(My.Settings.FromDate, "yyyyMMdd")))
+                Cmd.Parameters.AddWithValue("@ToDay", CInt(Format(RangeToDate(), "yyyyMMdd")))
+            End If
+            DataRdr = Cmd.ExecuteReader()
+            While DataRdr.Read()
+                Dim readings(8) As Double
+                For anIndex As Integer = 0 To 8
+                    readings(anIndex) = CDbl(DataRdr(anIndex + 4))
+                Next
+                HourlyData(New DateTime(CInt(DataRdr("Year")), CInt(DataRdr("Month")), CInt(DataRdr("Day")), CInt(DataRdr("Hour")), 0, 0)) = readings
+            End While
+            DataRdr.Close()
+        Catch ex As Exception
+            tenLog("DB error: " & ex.Message)
+        Finally
+            Conn.Close()
+        End Try
+
+    End Sub
+
+    Private Function RangeToDate() As DateTime
+
+        If My.Settings.UseToday Then Return Today
+        Return My.Settings.ToDate
+
+    End Function
+
+    ''' <summary>
+    ''' Sums the nine channels of HourlyData over the rows that share a key, e.g. their day.
+    ''' </summary>
+    Private Function SumHourlyData(ByVal KeyOf As Func(Of DateTime, DateTime)) As SortedList(Of DateTime, Double())
+
+        Dim sums As New SortedList(Of DateTime, Double())
+        For Each row As KeyValuePair(Of DateTime, Double()) In HourlyData
+            Dim key As DateTime = KeyOf(row.Key)
+            If Not sums.ContainsKey(key) Then sums.Add(key, New Double(8) {})
+            For anIndex As Integer = 0 To 8
+                sums(key)(anIndex) += row.Value(anIndex)
+            Next
+        Next
+        Return sums
+
+    End Function
+
     Private Sub AddGridRow(ByVal RowYear As Object, ByVal RowMonth As Object, ByVal RowDay As Object, ByVal RowHour As Object, ByVal Readings() As Double)
+
+        ' The grid is filled only while it is shown; showing its tab fills it.
+        If tabEcm.SelectedTab IsNot pagData Then Exit Sub
 
         Dim cells As New List(Of Object)
         cells.AddRange(New Object() {RowYear, RowMonth, RowDay, RowHour, Format(GetTotalPower(Readings), "#,0")})
