@@ -14,14 +14,8 @@ Public Class EcmChartTests
         Assert.Equal("", chart.CreateRealtimeChart(data))
         Using image As New Bitmap(ChartFile)
             Assert.Equal(New Size(800, 400), image.Size)
-            Dim colours As New HashSet(Of Integer)
-            For x As Integer = 0 To image.Width - 1 Step 2
-                For y As Integer = 0 To image.Height - 1 Step 2
-                    colours.Add(image.GetPixel(x, y).ToArgb)
-                Next
-            Next
-            Assert.Contains(Color.Red.ToArgb, colours)
-            Assert.Contains(Color.Blue.ToArgb, colours)
+            Assert.True(FormHost.HasColour(image, Color.Red))
+            Assert.True(FormHost.HasColour(image, Color.Blue))
         End Using
     End Sub
 

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Starts frmMain as the program does, with settings reset and a UDP port of its own, and pumps
-''' its messages while a test waits.
+''' Starts frmMain as the program does, with default settings and a UDP port of its own, and
+''' pumps its messages while a test waits.
 ''' </summary>
 Friend Class FormHost
     Implements IDisposable
@@ -17,19 +17,26 @@ Friend Class FormHost
     End Property
 
     ''' <summary>
-    ''' Resets the settings; Prepare may change them before the form loads.
+    ''' Prepare may change the settings before the form loads. A restart keeps the saved settings.
     ''' </summary>
-    Public Sub New(Optional ByVal Prepare As Action(Of tenEcmCharts.My.MySettings) = Nothing)
-        ' Reset does not restore the defaults under Mono, so each setting gets its default here.
-        For Each setting As Configuration.SettingsProperty In Settings.Properties
-            Settings(setting.Name) = New Configuration.SettingsPropertyValue(setting).PropertyValue
-        Next
-        NextPort += 1
-        Port = NextPort
-        Settings.UdpPort = Port
-        Settings.UpgradeSettings = False
-        Settings.DbFilePath = Path.Combine(Path.GetTempPath(), "no-such-tenEcm12xx.db3")
-        If Prepare IsNot Nothing Then Prepare(Settings)
+    Public Sub New(Optional ByVal Prepare As Action(Of tenEcmCharts.My.MySettings) = Nothing, Optional ByVal Restart As Boolean = False)
+        If Restart Then
+            Settings.Reload()
+        Else
+            ' Starts as a first start does: Reset does not restore the defaults under Mono, so the
+            ' saved settings file is removed.
+            For Each config As String In Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories)
+                If config.Contains("tenEcmCharts.Tests") Then File.Delete(config)
+            Next
+            Settings.Reload()
+            NextPort += 1
+            Settings.UdpPort = NextPort
+            Settings.UpgradeSettings = False
+            Settings.DbFilePath = Path.Combine(Path.GetTempPath(), "no-such-tenEcm12xx.db3")
+            If Prepare IsNot Nothing Then Prepare(Settings)
+            Settings.Save()
+        End If
+        Port = Settings.UdpPort
         Form = New tenEcmCharts.frmMain
         Form.Show()
         WaitFor(Function() Form.lstLog.Items.Count > 0 AndAlso Form.picChart.Visible, "the form to start")
@@ -59,14 +66,42 @@ Friend Class FormHost
     Public Sub Send(ParamArray Packets() As String)
         Using client As New UdpClient
             For Each packet As String In Packets
-                Dim bytes() As Byte = Encoding.ASCII.GetBytes(packet)
-                client.Send(bytes, bytes.Length, "127.0.0.1", Port)
+                client.Send(Encoding.ASCII.GetBytes(packet), packet.Length, "127.0.0.1", Port)
             Next
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Presses Button and lets Answer answer the dialog it shows.
+    ''' </summary>
+    Public Sub AnswerDialog(ByVal Button As Button, ByVal Answer As Action(Of Form))
+        Dim answering As New Timer With {.Interval = 200}
+        AddHandler answering.Tick, Sub()
+                                       Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f IsNot Form)
+                                       If dialog Is Nothing Then Exit Sub
+                                       answering.Stop()
+                                       Answer(dialog)
+                                   End Sub
+        answering.Start()
+        Button.PerformClick()
+    End Sub
+
     Public Function LogText() As String
         Return String.Join(vbLf, Form.lstLog.Items.Cast(Of String))
+    End Function
+
+    Public Function GridRows() As String()
+        Return Form.grdEcm.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToArray
+    End Function
+
+    Public Shared Function HasColour(ByVal Chart As Image, ByVal Colour As Color) As Boolean
+        Dim pixels As New Bitmap(Chart)
+        For x As Integer = 0 To pixels.Width - 1
+            For y As Integer = 0 To pixels.Height - 1
+                If pixels.GetPixel(x, y).ToArgb = Colour.ToArgb Then Return True
+            Next
+        Next
+        Return False
     End Function
 
     ''' <summary>
@@ -85,11 +120,13 @@ Friend Class FormHost
         Return dbFile
     End Function
 
-    Public Function GridRows() As String()
-        Return Form.grdEcm.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))).ToArray
-    End Function
-
+    ''' <summary>
+    ''' Closing the form leaves the receiver open, as the program's exit frees its port; a test
+    ''' frees it here for the next form.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        Dim receiver As Object = GetType(tenEcmCharts.frmMain).GetProperty("EcmReceiver", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Form)
+        receiver.Close()
         Form.Close()
         Form.Dispose()
         Application.DoEvents()

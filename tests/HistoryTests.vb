@@ -77,6 +77,7 @@ Public Class HistoryTests
     <Fact>
     Public Sub ChoosingAFileWithoutTheTableOffersRealTimeOnly()
         Dim noTable As String = Path.GetTempFileName()
+        ' What the Browse button does with the file chosen in its dialog.
         Dim openDbFile = GetType(tenEcmCharts.frmMain).GetMethod("OpenDbFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Using host As FormHost = Start("Every Month")
             openDbFile.Invoke(host.Form, {noTable})

@@ -14,11 +14,11 @@ Public Class ReceiverTests
                 Next
             End Using
             Dim limit As DateTime = Now.AddSeconds(5)
-            While readings.Count < 1 And Now < limit
+            While (readings.Count < 1 Or errors.Count < 2) And Now < limit
                 Threading.Thread.Sleep(10)
             End While
 
-            Assert.Equal({"Dropped bad packet: 1,2,3", "Dropped bad packet: 1,x,0,0,0,0,0,0,0,0"}, errors.ToArray)
+            Assert.Equal({"Dropped bad packet: 1,2,3", "Dropped bad packet: 1,x,0,0,0,0,0,0,0,0"}, errors.OrderBy(Function(m) m))
             Assert.Equal({42, 1.5, 2, 3, 4, 5, 6, 7, 8, 9.25}, readings.Single)
         Finally
             receiver.Close()

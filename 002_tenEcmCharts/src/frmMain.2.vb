@@ -444,11 +444,12 @@ Partial Public Class frmMain
 
         If Not UpAndRunning Then Exit Sub
 
+        ' Collections are saved as new ones: under Mono one changed in place may be saved empty.
+        Dim choice As New Specialized.StringCollection
         For anIndex As Integer = 0 To 8
-            My.Settings.SelectedChannels(anIndex) = ChannelCbos(anIndex).SelectedIndex.ToString
+            choice.Add(ChannelCbos(anIndex).SelectedIndex.ToString)
         Next
-        ' Assigned back so that a changed default collection is saved under Mono too.
-        My.Settings.SelectedChannels = My.Settings.SelectedChannels
+        My.Settings.SelectedChannels = choice
         My.Settings.Save()
 
         FillSelectedChannels()
@@ -462,8 +463,10 @@ Partial Public Class frmMain
         dlgColor.Color = colorButton.BackColor
         If dlgColor.ShowDialog() = DialogResult.OK Then
             colorButton.BackColor = dlgColor.Color
-            My.Settings.ChannelColors(colorButton.Tag) = dlgColor.Color.ToArgb.ToString
-            My.Settings.ChannelColors = My.Settings.ChannelColors
+            Dim colors As New Specialized.StringCollection
+            colors.AddRange(My.Settings.ChannelColors.Cast(Of String).ToArray)
+            colors(colorButton.Tag) = dlgColor.Color.ToArgb.ToString
+            My.Settings.ChannelColors = colors
             My.Settings.Save()
             GenerateChart()
         End If
@@ -583,6 +586,111 @@ Partial Public Class frmMain
         End If
 
         FillChartSelectionList()
+
+    End Sub
+
+    '------------------------------------------------
+    ' Chart Options
+    '------------------------------------------------
+    Private Sub btnSaveChannels_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveChannels.Click
+
+        Dim names As New Specialized.StringCollection
+        For anIndex As Integer = 0 To 8
+            names.Add(ChannelNamesTxts(anIndex).Text)
+        Next
+        My.Settings.ChannelNames = names
+        My.Settings.Save()
+        tenLog("Saved Channel Names")
+
+        ' Refilling the lists must not save the choice while it is being restored.
+        UpAndRunning = False
+        RefreshChannelNames()
+        UpAndRunning = True
+        GenerateChart()
+
+    End Sub
+
+    Private Sub btnClearChannels_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearChannels.Click
+
+        UpAndRunning = False
+        For anIndex As Integer = 0 To 8
+            ChannelCbos(anIndex).SelectedIndex = -1
+        Next
+        UpAndRunning = True
+        ChannelSelectedChanged(sender, e)
+
+    End Sub
+
+    ''' <summary>
+    ''' Shows or hides the list of chosen channels; hiding it redraws the chart without the
+    ''' channels unchecked there.
+    ''' </summary>
+    Private Sub btnSelectChannels_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectChannels.Click
+
+        If chklstChannels.Visible Then
+            chklstChannels.Visible = False
+            GenerateChart()
+        Else
+            chklstChannels.Height = chklstChannels.ItemHeight * (chklstChannels.Items.Count + 1)
+            chklstChannels.Visible = True
+        End If
+
+    End Sub
+
+    Private Sub btnSavePort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSavePort.Click
+
+        Dim port As Integer
+        If Not Integer.TryParse(txtUdpPort.Text, port) Then
+            tenLog("Invalid UDP Port refused: " & txtUdpPort.Text)
+            Exit Sub
+        End If
+
+        My.Settings.UdpPort = port
+        My.Settings.Save()
+        RestartReceiver()
+
+    End Sub
+
+    Private Sub btnSaveInterfaces_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveInterfaces.Click
+
+        My.Settings.NetworkInterface = cboNetworkInterfaces.Text
+        My.Settings.Save()
+        tenLog("Using Network Interface: " & My.Settings.NetworkInterface)
+        RestartReceiver()
+
+    End Sub
+
+    ''' <summary>
+    ''' Listens on the interface shown and the saved port from now on.
+    ''' </summary>
+    Private Sub RestartReceiver()
+
+        Dim address As IPAddress = IPAddress.Any
+        If cboNetworkInterfaces.Text <> "Any" Then address = IPAddress.Parse(cboNetworkInterfaces.Text)
+
+        EcmReceiver.Close()
+        Try
+            EcmReceiver = New tenEcmReceive.tenEcmReceive(address, My.Settings.UdpPort)
+            EcmReceiver.TimeOutSeconds = My.Settings.ReceiveTimeout
+            tenLog("Now Listening on UDP Port " & My.Settings.UdpPort)
+        Catch ex As Exception
+            tenLog("Cannot listen on UDP Port " & My.Settings.UdpPort & ": " & ex.Message)
+        End Try
+
+    End Sub
+
+    Private Sub btnSaveReceiveTimeout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveReceiveTimeout.Click
+
+        Dim seconds As Integer
+        If Not Integer.TryParse(txtReceiveTimeout.Text, seconds) Then
+            tenLog("Invalid Receive Timeout refused: " & txtReceiveTimeout.Text)
+            Exit Sub
+        End If
+
+        My.Settings.ReceiveTimeout = seconds
+        My.Settings.Save()
+        EcmReceiver.TimeOutSeconds = seconds
+        tenLog("Receive Timeout: " & seconds & " seconds")
 
     End Sub
 
