@@ -60,6 +60,22 @@ Public Class HistoryTests
     End Sub
 
     <Fact>
+    Public Sub SwitchingChartTypeSavesItAndShowsItsControls()
+        Using host As FormHost = Start("Every Hour")
+            host.Form.cboChartType.SelectedItem = "Every Day"
+            Assert.Equal("Every Day", FormHost.Settings.ChartType)
+            Assert.Equal("Every Day (Watt Hours)", host.Form.lblChartTitle.Text)
+            Assert.True(host.Form.pnlDates.Visible)
+            Assert.False(host.Form.cboShowLastMinutes.Visible)
+
+            host.Form.cboChartType.SelectedItem = "Real Time"
+            Assert.False(host.Form.pnlDates.Visible)
+            Assert.True(host.Form.cboShowLastMinutes.Visible)
+            Assert.Null(host.Form.picChart.Image)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DateRangeNarrowsTheRowsAndIsSaved()
         Using host As FormHost = Start("Every Day")
             host.Form.chkDates.Checked = True

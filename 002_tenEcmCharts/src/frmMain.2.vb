@@ -665,16 +665,15 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub RestartReceiver()
 
-        Dim address As IPAddress = IPAddress.Any
-        If cboNetworkInterfaces.Text <> "Any" Then address = IPAddress.Parse(cboNetworkInterfaces.Text)
-
         EcmReceiver.Close()
         Try
+            Dim address As IPAddress = IPAddress.Any
+            If cboNetworkInterfaces.Text <> "Any" Then address = IPAddress.Parse(cboNetworkInterfaces.Text)
             EcmReceiver = New tenEcmReceive.tenEcmReceive(address, My.Settings.UdpPort)
             EcmReceiver.TimeOutSeconds = My.Settings.ReceiveTimeout
             tenLog("Now Listening on UDP Port " & My.Settings.UdpPort)
         Catch ex As Exception
-            tenLog("Cannot listen on UDP Port " & My.Settings.UdpPort & ": " & ex.Message)
+            tenLog("Cannot listen on " & cboNetworkInterfaces.Text & " UDP Port " & My.Settings.UdpPort & ": " & ex.Message)
         End Try
 
     End Sub
