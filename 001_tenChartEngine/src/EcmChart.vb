@@ -214,9 +214,13 @@ Public Class EcmChart
         clientChart = New Bitmap(1, 1)
         GraphGrid = Graphics.FromImage(clientChart)
         paneChart.AxisChange(GraphGrid)
+        GraphGrid.Dispose()
+        clientChart.Dispose()
 
         Try
-            paneChart.GetImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+            Using chartImage As Bitmap = paneChart.GetImage
+                chartImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+            End Using
             sMessage = ""
         Catch ex As Exception
             sMessage = ex.Message
@@ -277,7 +281,11 @@ Public Class EcmChart
         clientChart = New Bitmap(1, 1)
         GraphGrid = Graphics.FromImage(clientChart)
         paneChart.AxisChange(GraphGrid)
-        paneChart.GetImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+        GraphGrid.Dispose()
+        clientChart.Dispose()
+        Using chartImage As Bitmap = paneChart.GetImage
+            chartImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+        End Using
         Return _ChartFile
     End Function
 
@@ -331,7 +339,11 @@ Public Class EcmChart
         clientChart = New Bitmap(1, 1)
         GraphGrid = Graphics.FromImage(clientChart)
         paneChart.AxisChange(GraphGrid)
-        paneChart.GetImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+        GraphGrid.Dispose()
+        clientChart.Dispose()
+        Using chartImage As Bitmap = paneChart.GetImage
+            chartImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+        End Using
         Return _ChartFile
     End Function
 
@@ -428,7 +440,11 @@ Public Class EcmChart
         clientChart = New Bitmap(1, 1)
         GraphGrid = Graphics.FromImage(clientChart)
         paneChart.AxisChange(GraphGrid)
-        paneChart.GetImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+        GraphGrid.Dispose()
+        clientChart.Dispose()
+        Using chartImage As Bitmap = paneChart.GetImage
+            chartImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+        End Using
         Return _ChartFile
     End Function
 
@@ -511,7 +527,11 @@ Public Class EcmChart
         clientChart = New Bitmap(1, 1)
         GraphGrid = Graphics.FromImage(clientChart)
         paneChart.AxisChange(GraphGrid)
-        paneChart.GetImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+        GraphGrid.Dispose()
+        clientChart.Dispose()
+        Using chartImage As Bitmap = paneChart.GetImage
+            chartImage.Save(_ChartFile, Imaging.ImageFormat.Png)
+        End Using
         Return _ChartFile
     End Function
 
