@@ -54,11 +54,11 @@ Partial Public Class frmMain
 		'------------------------------------------------
 		' Setup the Network Receive Interface
 		'------------------------------------------------
-		Dim anInteface As Integer
+		Dim anIndex As Integer
 
 		Dim addresses() As String = GetIpAddresses()
-		For anInteface = 0 To addresses.Length - 1
-			cboNetworkInterfaces.Items.Add(addresses(anInteface))
+		For anIndex = 0 To addresses.Length - 1
+			cboNetworkInterfaces.Items.Add(addresses(anIndex))
 		Next
 
 		' FindStringExact returns -1 when the saved interface is no longer present, so the first
@@ -119,9 +119,9 @@ Partial Public Class frmMain
 		'----------------------------------------------
 		' Setup Tab Control titles and Chart Options
 		'----------------------------------------------
-		For anInteface = 0 To tabEcm.TabCount - 1
+		For anIndex = 0 To tabEcm.TabCount - 1
 			' TabNames needs at least as many entries as there are tabs.
-			tabEcm.TabPages(anInteface).Text = TabNames(anInteface)
+			tabEcm.TabPages(anIndex).Text = TabNames(anIndex)
 		Next
 
 		FillChartSelectionList()
@@ -146,8 +146,8 @@ Partial Public Class frmMain
 
         ' Handlers are attached only after RefreshChannelNames, so selection changes it makes do
         ' not reach ChannelSelectedChanged.
-        For anInteface = 0 To 8
-            AddHandler ChannelCbos(anInteface).SelectedIndexChanged, AddressOf ChannelSelectedChanged
+        For anIndex = 0 To 8
+            AddHandler ChannelCbos(anIndex).SelectedIndexChanged, AddressOf ChannelSelectedChanged
         Next
 
         ' 1 and 2 select a single channel and 3 selects both; any other value falls back to
@@ -177,12 +177,12 @@ Partial Public Class frmMain
         ChannelNamesTxts.Add(txtAux4)
         ChannelNamesTxts.Add(txtAux5)
 
-        For anInteface = 0 To 8
+        For anIndex = 0 To 8
             ' The Tag carries the index 0 to 8 so one shared handler can tell which name changed;
             ' ChannelNames needs at least nine entries.
-            ChannelNamesTxts(anInteface).Tag = anInteface
-            Dim channelText As String = My.Settings.ChannelNames(anInteface)
-            ChannelNamesTxts(anInteface).Text = channelText
+            ChannelNamesTxts(anIndex).Tag = anIndex
+            Dim channelText As String = My.Settings.ChannelNames(anIndex)
+            ChannelNamesTxts(anIndex).Text = channelText
         Next
 
         ' ------------------------------------------------
@@ -199,13 +199,13 @@ Partial Public Class frmMain
         ChannelColorsBtns.Add(btnColor8)
         ChannelColorsBtns.Add(btnColor9)
 
-        For anInteface = 0 To 9
-            ChannelColorsBtns(anInteface).BackColor = Color.FromArgb(-256)  ' Yellow
+        For anIndex = 0 To 9
+            ChannelColorsBtns(anIndex).BackColor = Color.FromArgb(-256)  ' Yellow
             ' Colours are stored as ARGB integer strings; the Tag gives ChannelColorClick the
             ' index into ChannelColors.
-            ChannelColorsBtns(anInteface).BackColor = Color.FromArgb(CInt(My.Settings.ChannelColors(anInteface)))
-            ChannelColorsBtns(anInteface).Tag = anInteface
-            AddHandler ChannelColorsBtns(anInteface).Click, AddressOf ChannelColorClick
+            ChannelColorsBtns(anIndex).BackColor = Color.FromArgb(CInt(My.Settings.ChannelColors(anIndex)))
+            ChannelColorsBtns(anIndex).Tag = anIndex
+            AddHandler ChannelColorsBtns(anIndex).Click, AddressOf ChannelColorClick
         Next
 
         '----------------------------------------------
