@@ -408,7 +408,7 @@ Public Class EcmChart
                 line.Line.Width = 1
                 ' Hides the connecting line so the total appears only as filled square markers
                 ' over the bars.
-                line.Line.IsVisible = 0
+                line.Line.IsVisible = False
                 line.Symbol.Fill = New Fill(Colours(0))
             Else
                 show = 0
@@ -493,11 +493,11 @@ Public Class EcmChart
                 pointTP = New PointPairList
                 For i = 0 To Data.Keys.Count - 1
                     ' Hour keys are used directly as x values.
-                    pointTP.Add(CDbl(Data.Keys.Item(i).ToString), Data.Values(i)(0))
+                    pointTP.Add(Data.Keys.Item(i), Data.Values(i)(0))
                 Next
                 line = paneChart.AddCurve(Legends(0), pointTP, Colours(0), SymbolType.Square)
                 line.Line.Width = 1
-                line.Line.IsVisible = 0
+                line.Line.IsVisible = False
                 line.Symbol.Fill = New Fill(Colours(0))
             Else
                 show = 0
@@ -510,7 +510,7 @@ Public Class EcmChart
             For y = 0 To SeriesCount - 1
                 point(y) = New PointPairList
                 For i = 0 To Data.Keys.Count - 1
-                    point(y).Add(CDbl(Data.Keys.Item(i).ToString), Data.Values(i)(y + show))
+                    point(y).Add(Data.Keys.Item(i), Data.Values(i)(y + show))
                     ReDim Preserve LabelsX(i)
                     ' Two-digit hour label, e.g. 7 becomes "07".
                     LabelsX(i) = Format(Data.Keys.Item(i), "00")
