@@ -181,8 +181,7 @@ Partial Public Class frmMain
             ' The Tag carries the index 0 to 8 so one shared handler can tell which name changed;
             ' ChannelNames needs at least nine entries.
             ChannelNamesTxts(anIndex).Tag = anIndex
-            Dim channelText As String = My.Settings.ChannelNames(anIndex)
-            ChannelNamesTxts(anIndex).Text = channelText
+            ChannelNamesTxts(anIndex).Text = My.Settings.ChannelNames(anIndex)
         Next
 
         ' ------------------------------------------------
