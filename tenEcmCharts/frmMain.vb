@@ -39,9 +39,9 @@ Partial Public Class frmMain
 		End If
 
 		' Ten colour buttons read ChannelColors(0) to (9) below, so shorter saved lists are padded
-		' here with "-256", the ARGB value the existing code marks as yellow.
+		' here with yellow.
 		While My.Settings.ChannelColors.Count < 10
-            My.Settings.ChannelColors.Add("-256")
+            My.Settings.ChannelColors.Add(Color.Yellow.ToArgb.ToString)
             My.Settings.Save()
             tenLog("Extended Settings.ChannelColors")
         End While
@@ -199,7 +199,7 @@ Partial Public Class frmMain
         ChannelColorsBtns.Add(btnColor9)
 
         For anIndex = 0 To 9
-            ChannelColorsBtns(anIndex).BackColor = Color.FromArgb(-256)  ' Yellow
+            ChannelColorsBtns(anIndex).BackColor = Color.Yellow
             ' Colours are stored as ARGB integer strings; the Tag gives ChannelColorClick the
             ' index into ChannelColors.
             ChannelColorsBtns(anIndex).BackColor = Color.FromArgb(CInt(My.Settings.ChannelColors(anIndex)))
