@@ -153,8 +153,8 @@ Public Class EcmChart
     ''' the file path and let save errors propagate.
     ''' </summary>
     Public Function CreateRealtimeChart(ByVal Data As SortedList(Of DateTime, Double())) As String
-        Dim clientChart As Bitmap
-        Dim GraphGrid As Graphics
+        Dim scratchBitmap As Bitmap
+        Dim scratchGraphics As Graphics
         Dim line As LineItem()
         Dim y As Integer
         Dim i As Integer
@@ -211,11 +211,11 @@ Public Class EcmChart
 
         ' The 1x1 bitmap exists only to supply a Graphics. AxisChange must run before GetImage so
         ' the scales fit the added curves.
-        clientChart = New Bitmap(1, 1)
-        GraphGrid = Graphics.FromImage(clientChart)
-        paneChart.AxisChange(GraphGrid)
-        GraphGrid.Dispose()
-        clientChart.Dispose()
+        scratchBitmap = New Bitmap(1, 1)
+        scratchGraphics = Graphics.FromImage(scratchBitmap)
+        paneChart.AxisChange(scratchGraphics)
+        scratchGraphics.Dispose()
+        scratchBitmap.Dispose()
 
         Try
             Using chartImage As Bitmap = paneChart.GetImage
@@ -230,8 +230,8 @@ Public Class EcmChart
     End Function
 
     Public Function CreateHourlyChart(ByVal Data As SortedList(Of DateTime, Double())) As String
-        Dim clientChart As Bitmap
-        Dim GraphGrid As Graphics
+        Dim scratchBitmap As Bitmap
+        Dim scratchGraphics As Graphics
         Dim line As LineItem()
         Dim y As Integer
         Dim i As Integer
@@ -278,11 +278,11 @@ Public Class EcmChart
             Next
         End If
 
-        clientChart = New Bitmap(1, 1)
-        GraphGrid = Graphics.FromImage(clientChart)
-        paneChart.AxisChange(GraphGrid)
-        GraphGrid.Dispose()
-        clientChart.Dispose()
+        scratchBitmap = New Bitmap(1, 1)
+        scratchGraphics = Graphics.FromImage(scratchBitmap)
+        paneChart.AxisChange(scratchGraphics)
+        scratchGraphics.Dispose()
+        scratchBitmap.Dispose()
         Using chartImage As Bitmap = paneChart.GetImage
             chartImage.Save(_ChartFile, Imaging.ImageFormat.Png)
         End Using
@@ -290,8 +290,8 @@ Public Class EcmChart
     End Function
 
     Public Function CreateDailyChart(ByVal Data As SortedList(Of DateTime, Double())) As String
-        Dim clientChart As Bitmap
-        Dim GraphGrid As Graphics
+        Dim scratchBitmap As Bitmap
+        Dim scratchGraphics As Graphics
         Dim line As LineItem()
         Dim y As Integer
         Dim i As Integer
@@ -336,11 +336,11 @@ Public Class EcmChart
             line(y).Line.Width = 2
         Next
 
-        clientChart = New Bitmap(1, 1)
-        GraphGrid = Graphics.FromImage(clientChart)
-        paneChart.AxisChange(GraphGrid)
-        GraphGrid.Dispose()
-        clientChart.Dispose()
+        scratchBitmap = New Bitmap(1, 1)
+        scratchGraphics = Graphics.FromImage(scratchBitmap)
+        paneChart.AxisChange(scratchGraphics)
+        scratchGraphics.Dispose()
+        scratchBitmap.Dispose()
         Using chartImage As Bitmap = paneChart.GetImage
             chartImage.Save(_ChartFile, Imaging.ImageFormat.Png)
         End Using
@@ -348,8 +348,8 @@ Public Class EcmChart
     End Function
 
     Public Function CreateMonthlyChart(ByVal Data As SortedList(Of DateTime, Double())) As String
-        Dim clientChart As Bitmap
-        Dim GraphGrid As Graphics
+        Dim scratchBitmap As Bitmap
+        Dim scratchGraphics As Graphics
         Dim line As LineItem
         Dim bars As BarItem()
         Dim point As PointPairList()
@@ -437,11 +437,11 @@ Public Class EcmChart
             paneChart.XAxis.Scale.TextLabels = LabelsX
         End If
 
-        clientChart = New Bitmap(1, 1)
-        GraphGrid = Graphics.FromImage(clientChart)
-        paneChart.AxisChange(GraphGrid)
-        GraphGrid.Dispose()
-        clientChart.Dispose()
+        scratchBitmap = New Bitmap(1, 1)
+        scratchGraphics = Graphics.FromImage(scratchBitmap)
+        paneChart.AxisChange(scratchGraphics)
+        scratchGraphics.Dispose()
+        scratchBitmap.Dispose()
         Using chartImage As Bitmap = paneChart.GetImage
             chartImage.Save(_ChartFile, Imaging.ImageFormat.Png)
         End Using
@@ -449,8 +449,8 @@ Public Class EcmChart
     End Function
 
     Public Function CreateAverageHourChart(ByVal Data As SortedList(Of Integer, Double())) As String
-        Dim clientChart As Bitmap
-        Dim GraphGrid As Graphics
+        Dim scratchBitmap As Bitmap
+        Dim scratchGraphics As Graphics
         Dim line As LineItem
         Dim bars As BarItem()
         Dim point As PointPairList()
@@ -524,11 +524,11 @@ Public Class EcmChart
             paneChart.XAxis.Scale.TextLabels = LabelsX
         End If
 
-        clientChart = New Bitmap(1, 1)
-        GraphGrid = Graphics.FromImage(clientChart)
-        paneChart.AxisChange(GraphGrid)
-        GraphGrid.Dispose()
-        clientChart.Dispose()
+        scratchBitmap = New Bitmap(1, 1)
+        scratchGraphics = Graphics.FromImage(scratchBitmap)
+        paneChart.AxisChange(scratchGraphics)
+        scratchGraphics.Dispose()
+        scratchBitmap.Dispose()
         Using chartImage As Bitmap = paneChart.GetImage
             chartImage.Save(_ChartFile, Imaging.ImageFormat.Png)
         End Using
