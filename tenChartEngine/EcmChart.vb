@@ -48,7 +48,7 @@ Public Class EcmChart
         _ChartFile = ChartFile
     End Sub
 
-#Region "Public properties for setting nessary chart appearnace information"
+#Region "Public properties for setting necessary chart appearance information"
 
     Public Property Width() As Integer
         Get
