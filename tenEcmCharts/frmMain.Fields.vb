@@ -68,7 +68,7 @@ Partial Public Class frmMain
     Public HourlyData As New SortedList(Of DateTime, Double())
     Private LastP As String = ""
     Friend ChartFile As String
-    Private TabNames() As Object = {"Chart Options", "Data", "Chart", "Log"}
+    Private TabNames() As String = {"Chart Options", "Data", "Chart", "Log"}
     Private PacketsReceived As Long = 0
     Private UpAndRunning As Boolean = False
     Private ChannelCbos As New List(Of ComboBox)
