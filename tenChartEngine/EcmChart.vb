@@ -382,7 +382,7 @@ Public Class EcmChart
         paneChart.YAxis.MajorGrid.Color = Color.Gray
         paneChart.YAxis.Scale.FontSpec.Size = _YaxisSize
         paneChart.XAxis.Scale.FontSpec.Size = _XaxisSize
-        ' Bars at the same x are drawn over one another, with later series on top, not placed side
+        ' Bars at the same x are drawn over one another, with earlier series on top, not placed side
         ' by side.
         paneChart.BarSettings.Type = BarType.Overlay
         paneChart.Legend.Position = LegendPos.Bottom
